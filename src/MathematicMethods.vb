@@ -249,7 +249,7 @@ Public Class MathematicMethods
         ''' Takes a two-dimensional array with zero-based indices, declared for instance as m(1, 1).
         ''' </summary>
         Sub New(ByVal m(,) As Single)
-            If Not UBound(m, 1) = 1 And Not UBound(m, 2) = 1 Then
+            If Not UBound(m, 1) = 1 Or Not UBound(m, 2) = 1 Then
                 ' vbCritical shows the error icon. The matrix returned after this exit has all
                 ' entries zero.
                 MsgBox("Error: Matrix dimensions must agree 2x2", vbCritical)
@@ -337,7 +337,7 @@ Public Class MathematicMethods
         ''' </summary>
         Public Sub New(ByVal m(,) As Single)
 
-            If Not UBound(m, 1) = 2 And Not UBound(m, 2) = 2 Then
+            If Not UBound(m, 1) = 2 Or Not UBound(m, 2) = 2 Then
                 MsgBox("Error: Matrix dimensions must agree 3x3", vbCritical)
                 ' As in Matrix2x2, the matrix returned after this exit has all nine entries zero.
                 Exit Sub
@@ -491,7 +491,7 @@ Public Class MathematicMethods
         ''' Expects an array declared as m(3, 3), four rows of four.
         ''' </summary>
         Public Sub New(ByVal m(,) As Single)
-            If Not UBound(m, 1) = 3 And Not UBound(m, 2) = 3 Then
+            If Not UBound(m, 1) = 3 Or Not UBound(m, 2) = 3 Then
                 MsgBox("Error: Matrix dimensions must agree 4x4", vbCritical)
                 ' The matrix returned after this exit has all sixteen entries zero.
                 Exit Sub

@@ -107,4 +107,17 @@ Public Class MathematicMethodsTests
                      {p3.X, p3.Y, p3.Z, v3.X, v3.Y, v3.Z, p2.X, p2.Y, v2.X, v2.Y})
     End Sub
 
+    <Fact>
+    Public Sub MatrixWithOneWrongDimensionShowsBoxAndLeavesZeros()
+        Dim a2 As New Matrix2x2(1, 1, 1, 1)
+        Dim a3 As New Matrix3x3(1, 1, 1, 1, 1, 1, 1, 1, 1)
+        Dim a4 As New Matrix4x4(1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1, 1)
+        Assert.Equal(1, BoxesShown(Sub() a2 = New Matrix2x2(New Single(1, 0) {})))
+        Assert.Equal(1, BoxesShown(Sub() a3 = New Matrix3x3(New Single(,) {{1, 2, 3, 4}, {5, 6, 7, 8}, {9, 10, 11, 12}})))
+        Assert.Equal(1, BoxesShown(Sub() a4 = New Matrix4x4(New Single(3, 2) {})))
+        Assert.Equal(New Matrix2x2(), a2)
+        Assert.Equal(New Matrix3x3(), a3)
+        Assert.Equal(New Matrix4x4(), a4)
+    End Sub
+
 End Class
